@@ -1,0 +1,1 @@
+<%@ WebService Language="vb" CodeBehind="ListSearch.asmx.vb" Class="AJAXEnabledWebApplication1.ListSearch" %>
