@@ -96,6 +96,16 @@ Partial Public Class DataTextSearch
 
     End Sub
 
+    ''' <summary>
+    ''' ValueChanged fires when a postback brings other text in the box, and only when OnChangedSubmit
+    ''' is True.
+    ''' </summary>
+    Protected Sub SBox_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles SBox.TextChanged
+        If Me.OnChangedSubmit = True Then
+            RaiseEvent ValueChanged(sender, e)
+        End If
+    End Sub
+
 #Region "  Functions and Properties Available to the Page   "
 
     ' /---------------------------------------------------------------------------\

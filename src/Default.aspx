@@ -8,7 +8,7 @@
 <body>
     <form id="form1" runat="server">
         <asp:ScriptManager ID="ScriptManager1" runat="server" />
-        <uc1:DataTextSearch ID="ColorSearchControl" runat="server" OnClickSubmit="true" WaterMarktext="Type a color" />
+        <uc1:DataTextSearch ID="ColorSearchControl" runat="server" OnClickSubmit="true" HighlightResults="true" WaterMarktext="Type a color" />
         <asp:UpdatePanel ID="resultPanel" runat="server">
             <ContentTemplate>
                 <asp:Label ID="ValueSelectedLbl" runat="server" /><br />

@@ -151,4 +151,29 @@ Public Class ListSearch
         Return items.ToArray
     End Function
 
+    ''' <summary>
+    ''' The same rules as GetColorsByName, over the 50 US states in alphabetical order with IDs 1 to
+    ''' 50.
+    ''' </summary>
+    <WebMethod()> _
+    Public Function GetStatesByName(ByVal prefixText As String, ByVal count As Integer) As String()
+
+        Dim MyStateTable As New DataTable
+        MyStateTable.Columns.Add("State")
+        MyStateTable.Columns.Add("ID")
+
+        Dim States() As String = Split("Alabama,Alaska,Arizona,Arkansas,California,Colorado,Connecticut,Delaware,Florida,Georgia,Hawaii,Idaho,Illinois,Indiana,Iowa,Kansas,Kentucky,Louisiana,Maine,Maryland,Massachusetts,Michigan,Minnesota,Mississippi,Missouri,Montana,Nebraska,Nevada,New Hampshire,New Jersey,New Mexico,New York,North Carolina,North Dakota,Ohio,Oklahoma,Oregon,Pennsylvania,Rhode Island,South Carolina,South Dakota,Tennessee,Texas,Utah,Vermont,Virginia,Washington,West Virginia,Wisconsin,Wyoming", ",")
+        For i As Integer = 0 To States.Length - 1
+            MyStateTable.Rows.Add(States(i), i + 1)
+        Next
+
+        Dim items As New List(Of String)
+        For Each myRow As DataRow In MyStateTable.Rows
+            If InStr(UCase(myRow("State").ToString), UCase(prefixText)) Then
+                items.Add(AutoCompleteExtender.CreateAutoCompleteItem(myRow("State"), myRow("ID")))
+            End If
+        Next
+        Return items.ToArray
+    End Function
+
 End Class

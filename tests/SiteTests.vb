@@ -35,6 +35,11 @@ Public Class SiteTests
     End Sub
 
     <Fact>
+    Public Sub StatesMatchAnywhereIgnoringCaseInTableOrder()
+        Assert.Equal({"New Hampshire 29", "New Jersey 30", "New Mexico 31", "New York 32"}, Search("GetStatesByName", "new"))
+    End Sub
+
+    <Fact>
     Public Sub TextThatIsNoColorIsShownEncodedAndUncoloured()
         Dim form As New Dictionary(Of String, String)
         For Each field As Match In Regex.Matches(Client.GetStringAsync(Site & "Default.aspx").Result, "<input type=""hidden"" name=""([^""]*)"" id=""[^""]*"" value=""([^""]*)""")
@@ -58,9 +63,11 @@ Public Class SiteTests
             Dim box = driver.FindElement(By.Id("ColorSearchControl_SBox"))
             Assert.Equal("Type a color", box.GetDomProperty("placeholder"))
 
+            ' Each suggestion marks the typed text; a click on the mark picks its item.
             box.SendKeys("gre")
-            wait.Until(Function(d) d.FindElements(By.XPath("//div[.='YellowGreen']")).Count = 1)
-            driver.FindElement(By.XPath("//div[.='YellowGreen']")).Click()
+            Dim marks = wait.Until(Function(d) If(d.FindElements(By.CssSelector("#ColorSearchControl_BoxFrame div > b")).Count = 4, d.FindElements(By.CssSelector("#ColorSearchControl_BoxFrame div > b")), Nothing))
+            Assert.All(marks, Sub(mark) Assert.Equal("GRE", mark.Text.ToUpperInvariant()))
+            driver.FindElement(By.XPath("//div[.='YellowGreen']/b")).Click()
             wait.Until(Function(d) d.FindElement(By.Id("ValueSelectedLbl")).Text = "The ID of the color you chose is: 4")
             Assert.Equal("The Text of the color you chose is: YellowGreen", driver.FindElement(By.Id("TextSelectedLbl")).Text)
             Assert.Equal("rgba(154, 205, 50, 1)", driver.FindElement(By.Id("TextSelectedLbl")).GetCssValue("color"))

@@ -48,6 +48,7 @@ AjaxControlToolkit.AutoCompleteBehavior.prototype = {
         var handler = this.get_events().getHandler(name);
         if (handler) handler(this, args);
     },
+    get_completionList: function() { return this._list; },
     add_populated: function(handler) { this.get_events().addHandler('populated', handler); },
     add_itemSelected: function(handler) { this.get_events().addHandler('itemSelected', handler); }
 };
