@@ -65,8 +65,9 @@ Public Class SiteTests
 
             ' Each suggestion marks the typed text; a click on the mark picks its item.
             box.SendKeys("gre")
-            Dim marks = wait.Until(Function(d) If(d.FindElements(By.CssSelector("#ColorSearchControl_BoxFrame div > b")).Count = 4, d.FindElements(By.CssSelector("#ColorSearchControl_BoxFrame div > b")), Nothing))
-            Assert.All(marks, Sub(mark) Assert.Equal("GRE", mark.Text.ToUpperInvariant()))
+            Dim marks = By.CssSelector("#ColorSearchControl_BoxFrame div > b")
+            wait.Until(Function(d) d.FindElements(marks).Count = 4)
+            Assert.All(driver.FindElements(marks), Sub(mark) Assert.Equal("GRE", mark.Text.ToUpperInvariant()))
             driver.FindElement(By.XPath("//div[.='YellowGreen']/b")).Click()
             wait.Until(Function(d) d.FindElement(By.Id("ValueSelectedLbl")).Text = "The ID of the color you chose is: 4")
             Assert.Equal("The Text of the color you chose is: YellowGreen", driver.FindElement(By.Id("TextSelectedLbl")).Text)
