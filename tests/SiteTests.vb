@@ -59,6 +59,8 @@ Public Class SiteTests
         options.AddArguments("--headless", "--no-sandbox", "--disable-gpu", "--disable-background-networking", "--disable-component-update", "--disable-sync", "--no-first-run")
         Using driver As New ChromeDriver(ChromeDriverService.CreateDefaultService("/usr/bin", "chromedriver"), options)
             Dim wait As New WebDriverWait(driver, TimeSpan.FromSeconds(30))
+            ' A partial update replaces the labels while the wait reads them.
+            wait.IgnoreExceptionTypes(GetType(StaleElementReferenceException))
             driver.Navigate().GoToUrl(Site & "Default.aspx")
             Dim box = driver.FindElement(By.Id("ColorSearchControl_SBox"))
             Assert.Equal("Type a color", box.GetDomProperty("placeholder"))
