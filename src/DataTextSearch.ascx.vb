@@ -130,15 +130,15 @@ Partial Public Class DataTextSearch
     <Browsable(True), Bindable(True)> _
     Public Property OnSelected() As String
         Get
-            Return _AutoCompleteExtender
+            Return _OnSelected
         End Get
 
         Set(ByVal value As String)
-            _AutoCompleteExtender = value
+            _OnSelected = value
         End Set
 
     End Property
-    Private _AutoCompleteExtender As String = ""
+    Private _OnSelected As String = ""
 
     <Browsable(True), Bindable(True)> _
     Public Property SelectedItemID() As String
