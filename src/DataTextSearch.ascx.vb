@@ -27,9 +27,6 @@ Partial Public Class DataTextSearch
                 textPrompt.Enabled = False
             End If
 
-            Dim hiddenID As String
-            hiddenID = HiddenControlID.ClientID
-
             ' Names carry the extender's ClientID so each instance on a page gets its own handler.
             ' When the clicked element has no value, the item is its parent. The script copies the
             ' value into the hidden field and the text into the box, then clicks subBtn so both
@@ -37,7 +34,7 @@ Partial Public Class DataTextSearch
             Dim scriptText As String = "function ControlClickSubmit_" + autoComplete1.ClientID + "(source, e)    {     var node;  var value = e.get_value();" & _
                                     "  if (value) node = e.get_item();        else  {    value = e.get_item().parentNode._value;    node = e.get_item().parentNode;  }" & _
                                     "  var text = (node.innerText) ? node.innerText : (node.textContent) ? node.textContent : node.innerHtml;  source.get_element().value = text;    " & _
-                                    "  document.getElementById('" + hiddenID + "').value = value;    " & _
+                                    "  document.getElementById('" + HiddenControlID.ClientID + "').value = value;    " & _
                                     "  var btn = document.getElementById('" + subBtn.ClientID + "');    " & _
                                     "  var bx = document.getElementById('" + SBox.ClientID + "');    " & _
                                     "  bx.value = text;    " & _
@@ -122,9 +119,9 @@ Partial Public Class DataTextSearch
         End Set
     End Property
     ''' <summary>
-    ''' CInt gives 300, which converts to a Unit of 300 pixels.
+    ''' 300 converts to a Unit of 300 pixels.
     ''' </summary>
-    Private _BoxWidth As Unit = CInt("300")
+    Private _BoxWidth As Unit = 300
 
 
     <Browsable(True), Bindable(True)> _
