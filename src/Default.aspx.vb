@@ -7,8 +7,8 @@ Partial Public Class _Default
 
     Protected Sub ColorSearchControl_ValueSelected(ByVal sender As Object, ByVal e As System.EventArgs) Handles ColorSearchControl.ValueSelected
 
-        ValueSelectedLbl.Text = "The ID of the color you chose is: " & Server.HtmlEncode(ColorSearchControl.SelectedItemID.ToString)
-        TextSelectedLbl.Text = "The Text of the color you chose is: " & Server.HtmlEncode(ColorSearchControl.SelectedItemText.ToString)
+        ValueSelectedLbl.Text = "The ID of the color you chose is: " & Server.HtmlEncode(ColorSearchControl.SelectedItemID)
+        TextSelectedLbl.Text = "The Text of the color you chose is: " & Server.HtmlEncode(ColorSearchControl.SelectedItemText)
         ' The text comes from the posted box, so it becomes a CSS colour only when it is made of
         ' letters, digits and hyphens. "Green-Blue" passes; "red;x" does not.
         If IsColorIdentifier(ColorSearchControl.SelectedItemText) Then
