@@ -140,9 +140,8 @@ Public Class ListSearch
         For Each myRow As DataRow In MyColorDataSet.Tables(0).Rows
             ' This matches anywhere in the name, not just at the start, and ignores case. For
             ' example, "green" finds Green, YellowGreen, BlueGreen and Green-Blue. An empty or
-            ' null prefix matches all sixteen rows. Lowercase "color" still finds the column
-            ' because column lookup falls back to a case-insensitive match.
-            If InStr(UCase(myRow("color").ToString), UCase(prefixText)) Then
+            ' null prefix matches all sixteen rows.
+            If InStr(UCase(myRow("Color").ToString), UCase(prefixText)) Then
                 ' Each entry carries both the name and its ID. The ID reaches the client as the
                 ' selected item's value.
                 items.Add(AutoCompleteExtender.CreateAutoCompleteItem(myRow("Color"), myRow("ID")))
